@@ -35,6 +35,15 @@ Partial Public Class Form2
     Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Label11 As System.Windows.Forms.Label
 
+    Dim GrLine, GrPoints, GrMediumPoints, GrBigPoints, GrBigPointsLine As Boolean
+    Dim Pic1 As System.Drawing.Bitmap
+    Dim FdeltaST, Fdelta01ST, Fdelta001ST, Fdelta0001ST, XMult As Double
+    Dim Xexp1, Yexp1, Xexp2, Yexp2, DHalf As Single
+    Dim FirstSpectrumOpen As Boolean
+    Dim CurFileOp, Test As String
+    Dim ABSF1, ABSF2, YMAX_p, YMIN_p, SF As Double
+    Dim BYTORDP As Integer
+
     Private Sub OpenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenToolStripMenuItem.Click
 
         Dialog3.ShowDialog()

@@ -36,6 +36,11 @@ Module Module1
     Public Const TRANSPARENT = 1
     Public Const OPAQUE = 2
     Public Const PS_SOLID = 0
+    Public Const OUT_DEFAULT_PRECIS = 0
+    Public Const CLIP_DEFAULT_PRECIS = 0
+    Public Const DEFAULT_QUALITY = 0
+    Public Const DEFAULT_PITCH = 0
+    Public Const FF_DONTCARE = 0
     Public Structure POINTAPI
         Dim x As Integer
         Dim y As Integer
