@@ -78,7 +78,7 @@ Partial Public Class Form2
 			End If
 			
 			For I = Len(FTitle) To 1 Step - 1
-				If Mid(FTitle, I, 1) = "\" Then
+				If Mid(FTitle, I, 1) = IO.Path.DirectorySeparatorChar Then
 					FTitle = Mid(FTitle, 1, I - 1)
 					Exit For
 				End If

@@ -291,7 +291,7 @@ TrataErro:
         ' Cuts the path at the last backslash to leave the folder. If there is no backslash, the
         ' path is used unchanged.
         For i = Len(ArqUsar) To 1 Step -1
-            If (Mid(ArqUsar, i, 1) = "\") Then
+            If (Mid(ArqUsar, i, 1) = IO.Path.DirectorySeparatorChar) Then
                 ArqUsar = Mid(ArqUsar, 1, i - 1)
                 Exit For
             End If

@@ -90,7 +90,7 @@ Module Module1
         ' is Nothing. A trailing backslash is simply dropped, so D:\Data\ gives D:\Data. S must be
         ' no longer than 32767 characters, the range of the Int16 counter.
         For i As Int16 = Len(S) To 1 Step -1
-            If Mid(S, i, 1) = "\" Then
+            If Mid(S, i, 1) = IO.Path.DirectorySeparatorChar Then
                 RemoveLast = Mid(S, 1, i - 1)
                 Exit For
             End If
@@ -100,7 +100,7 @@ Module Module1
         ' In D:\Data\Xmd1 the last backslash is at 8, so Mid(S, 9, 4) gives Xmd1. A trailing
         ' backslash gives an empty string, and no backslash gives Nothing rather than S.
         For i As Int16 = Len(S) To 1 Step -1
-            If Mid(S, i, 1) = "\" Then
+            If Mid(S, i, 1) = IO.Path.DirectorySeparatorChar Then
                 LastName = Mid(S, i + 1, Len(S) - i)
                 Exit For
             End If
