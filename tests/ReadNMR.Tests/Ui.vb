@@ -97,10 +97,19 @@ Friend Module Ui
         Raise(c, "OnMouse" & what, New MouseEventArgs(button, 1, CInt(x), 100, 0))
     End Sub
 
+    ''' <summary>A value of Form2's own, such as the vertical scale Ymultexp.</summary>
+    Function Field(ByVal f As Read_NMR.Form2, ByVal name As String) As Double
+        Return CDbl(GetType(Read_NMR.Form2).GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f))
+    End Function
+
     ''' <summary>The points from first to last that the plot shows.</summary>
     Function Shown(ByVal f As Read_NMR.Form2) As Integer()
-        Dim field = Function(n As String) CInt(GetType(Read_NMR.Form2).GetField(n, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f))
-        Return {field("NInic"), field("NFin")}
+        Return {CInt(Field(f, "NInic")), CInt(Field(f, "NFin"))}
+    End Function
+
+    ''' <summary>The pixel column where point sits in the plot as it is shown now.</summary>
+    Function Column(ByVal f As Read_NMR.Form2, ByVal point As Integer) As Single
+        Return CSng((point - Field(f, "NInic")) * Field(f, "NMultexp"))
     End Function
 
     ''' <summary>Clicks the button whose caption is text, as the user would.</summary>
