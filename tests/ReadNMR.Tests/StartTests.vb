@@ -6,6 +6,7 @@ Public Class StartTests
         Dim isForm2 As Boolean
         Dim enabled As New List(Of Boolean)
         Ui.Run(Sub()
+                   MyProject.Forms.Form2 = Nothing
                    Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
                        AddHandler timer.Tick, Sub()
                                                   Dim f = MyProject.Forms.Form2

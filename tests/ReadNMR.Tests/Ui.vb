@@ -107,6 +107,15 @@ Friend Module Ui
         Return {CInt(Field(f, "NInic")), CInt(Field(f, "NFin"))}
     End Function
 
+    ''' <summary>Zooms in ten times and scrolls so that the plot starts at point first.</summary>
+    Sub ZoomTo(ByVal f As Read_NMR.Form2, ByVal first As Integer)
+        For i = 1 To 10
+            f.Command12.PerformClick()
+        Next
+        f.HScrollBar1.Value = first - 1
+        Raise(f.HScrollBar1, "OnScroll", New ScrollEventArgs(ScrollEventType.ThumbPosition, first - 1))
+    End Sub
+
     ''' <summary>The pixel column where point sits in the plot as it is shown now.</summary>
     Function Column(ByVal f As Read_NMR.Form2, ByVal point As Integer) As Single
         Return CSng((point - Field(f, "NInic")) * Field(f, "NMultexp"))
