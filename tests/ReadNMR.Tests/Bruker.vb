@@ -7,15 +7,15 @@ Friend Module Bruker
     Public Const O1 As Double = 2470.5
     Public Const SWh As Double = 8012.82051282051
     Public Const Points As Integer = 4096
-    ' Peaks in ppm: TMS (moved by tmsPpm), a methyl at 1.25, 3.70 and the CHCl3 residue at 7.26.
+    ' Peaks in ppm: TMS at 0, a methyl at 1.25, 3.70 and the CHCl3 residue at 7.26, all moved by shift.
     Public ReadOnly Heights() As Double = {300000, 400000, 200000, 500000}
 
     Function Make(ByVal name As String, Optional ByVal big As Boolean = False, Optional ByVal nucleus As String = "1H",
-                  Optional ByVal acqus As Boolean = True, Optional ByVal tmsPpm As Double = 0) As String
+                  Optional ByVal acqus As Boolean = True, Optional ByVal shift As Double = 0) As String
         Dim expDir = Path.Combine(Path.GetTempPath(), "readnmr-" & Guid.NewGuid().ToString("N"), name, "1")
         Dim pdata = Path.Combine(expDir, "pdata", "1")
         Directory.CreateDirectory(pdata)
-        Dim shifts() As Double = {tmsPpm, 1.25, 3.7, 7.26}
+        Dim shifts() As Double = {shift, 1.25 + shift, 3.7 + shift, 7.26 + shift}
         Dim values(Points - 1) As Integer
         For i = 0 To Points - 1
             Dim hz = O1 + SWh / 2 - i * SWh / (Points - 1), y = 0.0

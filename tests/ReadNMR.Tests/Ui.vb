@@ -42,10 +42,11 @@ Friend Module Ui
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
 
-    ''' <summary>The main window, as the application framework opens it.</summary>
+    ''' <summary>A new main window, the default instance that the application framework shows.</summary>
     Function MainWindow() As Read_NMR.Form2
+        MyProject.Forms.Form2 = Nothing
         Dim f = MyProject.Forms.Form2
-        If Not f.Visible Then f.Show()
+        f.Show()
         Application.DoEvents()
         Return f
     End Function
