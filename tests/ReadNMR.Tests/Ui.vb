@@ -98,6 +98,18 @@ Friend Module Ui
         Raise(c, "OnMouse" & what, New MouseEventArgs(button, 1, CInt(x), 100, 0))
     End Sub
 
+    ''' <summary>
+    ''' Points at column x of the plot and clicks where a user's click goes: to the child of Panel1
+    ''' under the pointer.
+    ''' </summary>
+    Sub ClickOnPlot(ByVal f As Read_NMR.Form2, ByVal button As MouseButtons, ByVal x As Single)
+        Mouse(f.PictureBox1, "Move", MouseButtons.None, x)
+        Dim pointer = f.PictureBox1.PointToScreen(New Point(CInt(x), 100))
+        Dim target = f.Panel1.GetChildAtPoint(f.Panel1.PointToClient(pointer))
+        Dim there = target.PointToClient(pointer)
+        Raise(target, "OnMouseDown", New MouseEventArgs(button, 1, there.X, there.Y, 0))
+    End Sub
+
     ''' <summary>A value of Form2's own, such as the vertical scale Ymultexp.</summary>
     Function Field(ByVal f As Read_NMR.Form2, ByVal name As String) As Double
         Return CDbl(GetType(Read_NMR.Form2).GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f))

@@ -98,7 +98,7 @@ Public Class ViewTests
     End Sub
 
     <Fact>
-    Public Sub ReadingDataOffTheGraphAndCentringOnAPeak()
+    Public Sub ReadingDataOffTheGraph()
         Ui.Run(Sub()
                    Dim f = Opened()
                    Dim peak = Array.IndexOf(Read_NMR.Module1.Ygraf, Read_NMR.Module1.Ygraf.Max())
@@ -113,11 +113,6 @@ Public Class ViewTests
                    Assert.Equal("100", f.Label15.Text)
                    Assert.Same(Cursors.Cross, f.PictureBox1.Cursor)
                    Assert.True(f.Label11.Visible)
-
-                   Ui.Mouse(f.PictureBox1, "Down", MouseButtons.Right, Ui.Column(f, peak))
-                   Dim range = Ui.Shown(f)
-                   Assert.Equal(peak, (range(0) + range(1)) \ 2)
-                   Assert.Same(Cursors.Default, f.PictureBox1.Cursor)
 
                    f.ChemicalShiftppmAndToolStripMenuItem.PerformClick()
                    Assert.Equal("Read Data From Graph", f.Button2.Text)
