@@ -156,7 +156,7 @@ Partial Public Class Form2
 					'SWh ==========================
 				ElseIf Mid(C1, 1, 7) = "##$SW_h" Then 
 					List4.Items.Add(C1)
-					C1 = Mid(C1, 10, Len(C1) - 11)
+					C1 = Mid(C1, 10, Len(C1) - 9)
 					SWh = Val(C1)
 					List4.Items.Add("SWh=" & CStr(SWh))
 					'TD ===========================
@@ -347,7 +347,7 @@ Partial Public Class Form2
 		NFin = CInt(NTMSNew + RefWidth / 2)
 		
 		' A window that does not fit leaves the view unchanged.
-		If NInic >= 0 And NFin <= NPont Then
+		If NInic >= 1 And NFin <= NPont Then
 			NMultexp = PictureBox1.ClientRectangle.Width / (NFin - NInic)
 			ScrollActive = False
 			HScrollBar1.Minimum = 0
@@ -409,7 +409,7 @@ Partial Public Class Form2
 		
 		GrafMesmoWnd(DC, 0, PicOb)
 		
-		DeleteObject(DC)
+		ReleaseDC(PicOb.Handle, DC)
 		
 	End Sub
 	
@@ -424,7 +424,7 @@ Partial Public Class Form2
 		
 		GrafMesmoWnd(DC, 0, PicOb)
 		
-		DeleteObject(DC)
+		ReleaseDC(PicOb.Handle, DC)
 		
 	End Sub
 	

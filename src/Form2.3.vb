@@ -146,6 +146,8 @@ Partial Public Class Form2
         'tracinho de referencia e deltas tracinho de referencia e deltas
         '-------------------------------------------------------------
 
+        SelectObject(HpDC, hPenOld)
+        DeleteObject(hPen)
         hPen = CreatePen(PS_SOLID, 0, ColorTranslator.ToOle(Color.Black))
         SelectObject(HpDC, hPen)
 
@@ -190,6 +192,7 @@ Partial Public Class Form2
         ' one (1 when the span is under 1 ppm). 0.1 ppm ticks are drawn only for spans under 14
         ' ppm and labelled only under 3 ppm, so the scale does not crowd.
         If NInt <= 14 Then
+            SelectObject(HpDC, hFontOld)
             DeleteObject(hFont1)
 
 
@@ -241,6 +244,7 @@ Partial Public Class Form2
         ' 1.4 ppm and get labels under 0.3 ppm. If the 0.1 block was skipped, i still holds the
         ' larger whole-ppm count and this block is skipped too.
         If NInt <= 14 Then
+            SelectObject(HpDC, hFontOld)
             DeleteObject(hFont1)
             heigth = -9
             width = 0
@@ -289,6 +293,7 @@ Partial Public Class Form2
         ' Same cascade one decade finer: 0.001 ticks need a span under 0.14 ppm and get labels
         ' under 0.03 ppm.
         If NInt <= 14 Then
+            SelectObject(HpDC, hFontOld)
             DeleteObject(hFont1)
             heigth = -8
             width = 0
@@ -466,6 +471,7 @@ Partial Public Class Form2
             'colocação dos deltas de 0.1 ppm
             NInt = i
             If NInt <= 14 Then
+                drawFont.Dispose()
                 drawFont = New Drawing.Font("Times New Roman", 8)
                 For i = 0 To Int((XnmrHz(NInic) - XnmrHz(NFin)) / SFMeu * 10)
                     XPic = Round((XnmrHz(NInic) / SFMeu - Fdelta01ST + i / 10) * XMult)
@@ -490,6 +496,7 @@ Partial Public Class Form2
             'colocação dos deltas de 0.01 ppm
             NInt = i
             If NInt <= 14 Then
+                drawFont.Dispose()
                 drawFont = New Drawing.Font("Times New Roman", 7)
                 For i = 0 To Int((XnmrHz(NInic) - XnmrHz(NFin)) / SFMeu * 100)
                     XPic = Round((XnmrHz(NInic) / SFMeu - Fdelta001ST + i / 100) * XMult)
@@ -515,6 +522,7 @@ Partial Public Class Form2
             'colocação dos deltas de 0.001 ppm
             NInt = i
             If NInt <= 14 Then
+                drawFont.Dispose()
                 drawFont = New Drawing.Font("Times New Roman", 6)
                 For i = 0 To Int((XnmrHz(NInic) - XnmrHz(NFin)) / SFMeu * 1000)
                     XPic = Round((XnmrHz(NInic) / SFMeu - Fdelta0001ST + i / 1000) * XMult)
@@ -537,11 +545,13 @@ Partial Public Class Form2
                 Next i
 
             End If
-
-            'show the picture in the picture box
-            PictureBox1.Image = Pic1
-            PictureBox1.Refresh()
+            drawFont.Dispose()
         End If
+
+        'show the picture in the picture box
+        PictureBox1.Image = Pic1
+        PictureBox1.Refresh()
+        newPic1.Dispose()
 
     End Sub
 
@@ -619,7 +629,7 @@ Partial Public Class Form2
     Private Sub HScrollBar1_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles HScrollBar1.Scroll
         If ScrollActive = False Then Exit Sub
 
-        Dim intervalo As Short
+        Dim intervalo As Integer
         intervalo = NFin - NInic
 
         ' The width NFin - NInic is kept and only the start moves; value 0 means point 1.

@@ -647,7 +647,7 @@ Partial Public Class Form2
 		' Format 14 is CF_ENHMETAFILE.
 		Dummy = SetClipboardData(14, HFileCode)
 		RetVal2 = CloseClipboard()
-		Call DeleteEnhMetaFile(HFileCode)
+		If Dummy = IntPtr.Zero Then Call DeleteEnhMetaFile(HFileCode)
 		Call ReleaseDC(0, DeskHDC)
 		Copiando = False
 

@@ -120,6 +120,9 @@ NotSelected:
         Dim TempBE(4) As Byte
         Dim TempSe8 As Integer
 
+        ' The handler covers the parameter reads as well as the binary read below.
+        On Error GoTo TrataErro
+
         If ReadWithAcqus Then
             ' This must run before the point loop because it sets BigEnd, which picks the byte
             ' order used below.
@@ -143,9 +146,6 @@ NotSelected:
             End If
 
         End If
-
-        ' The handler covers only the binary read below; the parameter reads above run outside it.
-        On Error GoTo TrataErro
 
 TryOpen:
 

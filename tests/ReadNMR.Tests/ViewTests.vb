@@ -31,6 +31,12 @@ Public Class ViewTests
                    f.Command3.PerformClick()
                    Assert.Equal({1, 4096}, Ui.Shown(f))
                    Assert.False(f.Command13.Enabled OrElse f.HScrollBar1.Enabled OrElse f.Command3.Enabled)
+
+                   Ui.Open(f, Bruker.Make("long", pointCount:=65536))
+                   f.Command12.PerformClick()
+                   f.HScrollBar1.Value = 99
+                   Ui.Raise(f.HScrollBar1, "OnScroll", New ScrollEventArgs(ScrollEventType.ThumbPosition, 99))
+                   Assert.Equal({100, 52528}, Ui.Shown(f))
                End Sub)
     End Sub
 
