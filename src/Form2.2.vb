@@ -58,7 +58,6 @@ Partial Public Class Form2
 		Dim Header As System.Windows.Forms.ColumnHeader
 		Dim MaxFiles As Short
 		Dim I As Integer
-		Dim II, III As Integer
 		Dim C1 As String
 		Dim DByte As Byte
 		
@@ -113,11 +112,9 @@ Partial Public Class Form2
 		FileNotFound = False
 		List4.Items.Add(FTitle & "\acqus")
 		
-		I = 0
 		C1 = ""
 		
 		Do While Not EOF(2)
-			I = I + 1
 			FileGet(2, DByte)
 			C1 = C1 & Chr(DByte)
 			' Lines end at byte 10; the line feed is cut off before the key is tested.
@@ -250,7 +247,6 @@ Partial Public Class Form2
 	End Sub
 	
 	Public Sub FindAdjReference()
-		Dim I As Integer
 		Dim N As Integer
 		Dim II As Short
 		Dim III As Integer
@@ -313,13 +309,8 @@ Partial Public Class Form2
 	
 	Public Sub FindAdjReferenceGeral()
 		Dim NTMSNew As Integer
-		Dim TMSHzNew As Double
 		Dim III As Integer
 		Dim N As Integer
-		Dim II As Integer
-		Dim TMSHzProv(200) As Double
-		Dim YgrafPeakProv(200) As Integer
-		Dim NPeaks As Short
 		Dim Dif As Double
 		Dim HzRef As Double
 		
@@ -399,7 +390,6 @@ Partial Public Class Form2
 	
 	Public Sub GrafMesmo(ByRef PicOb As Object)
 		Dim DC As IntPtr
-		Dim ItsY As Integer
 		
 		PicOb.Image = Nothing
 		
@@ -418,7 +408,6 @@ Partial Public Class Form2
 	''' </summary>
 	Public Sub GrafMesmoSemApagar(ByRef PicOb As Object)
 		Dim DC As IntPtr
-		Dim ItsY As Integer
 		
 		DC = GetDC(PicOb.Handle)
 		

@@ -285,7 +285,6 @@ Partial Public Class Form2
 		' MouseButtons.Left is &H100000, so integer division gives 1 for the left button alone, 0
 		' for no button, and other values for right, middle or combined buttons.
 		Dim Button As Short = e.Button \ &H100000
-		Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
 		Dim X As Single = e.X
 		Dim Y As Single = e.Y
 		

@@ -1,7 +1,3 @@
-Imports Microsoft.VisualBasic.FileIO.FileSystem
-
-Imports System.runtime.interopservices.marshal
-
 Partial Public Class Form2
     Inherits System.Windows.Forms.Form
 
@@ -40,7 +36,7 @@ Partial Public Class Form2
     Dim FdeltaST, Fdelta01ST, Fdelta001ST, Fdelta0001ST, XMult As Double
     Dim Xexp1, Yexp1, Xexp2, Yexp2, DHalf As Single
     Dim FirstSpectrumOpen As Boolean
-    Dim CurFileOp, Test As String
+    Dim CurFileOp As String
     Dim ABSF1, ABSF2, YMAX_p, YMIN_p, SF As Double
     Dim BYTORDP As Integer
 
@@ -96,8 +92,6 @@ WasSelected:
 
         ' OpenNMRFile reads the spectrum from CurFileOp, so this must be set before the call.
         CurFileOp = OpenFileDialog1.FileName
-
-        Test = CurFileOp
 
         OpenNMRFile()
 
@@ -299,10 +293,8 @@ TrataErro:
 
         FileOpen(1, ArqUsar & "\" & "procs", OpenMode.Binary, OpenAccess.Read)
 
-        i = 0
         Temp = ""
         While Not EOF(1)
-            i = i + 1
             FileGet(1, BySoma)
             Temp = Temp & Chr(BySoma)
 

@@ -1,9 +1,3 @@
-Imports System.Runtime.InteropServices
-Imports System.Drawing.Imaging
-Imports System.IO
-Imports System.Windows.Forms
-
-
 Module Module1
     Public NotOpen As Boolean
     Public NPontExp As Integer
