@@ -23,7 +23,7 @@ Partial Public Class Form2
         Dim resto2 As Single
         Dim vNintVar As String
         Dim NumStr As String
-        Dim ItemIndex As Short
+        Dim NumLen As Short
         Dim Y1 As Integer, X2 As Integer, Y2 As Integer
 
         '-----------------------------------desenhar o espectro
@@ -168,9 +168,9 @@ Partial Public Class Form2
         LineTo(HpDC, X2, Y2)
 
         NumStr = CStr(FdeltaST)
-        ItemIndex = Len(NumStr)
+        NumLen = Len(NumStr)
         ' Shifting left 2.5 px per character roughly centres the label under its tick.
-        TextOut(HpDC, X2 - ItemIndex * 2.5, Y2, NumStr, Len(NumStr))
+        TextOut(HpDC, X2 - NumLen * 2.5, Y2, NumStr, Len(NumStr))
 
         For i = 1 To Int((XnmrHz(NInic) - XnmrHz(NFin)) / SFMeu)
             XPic = Round((XnmrHz(NInic) / SFMeu - FdeltaST + i) * XMult)
@@ -181,9 +181,9 @@ Partial Public Class Form2
             LineTo(HpDC, X2, Y2)
 
             NumStr = CStr(FdeltaST - i)
-            ItemIndex = Len(NumStr)
+            NumLen = Len(NumStr)
 
-            TextOut(HpDC, X2 - ItemIndex * 2.5, Y2, NumStr, Len(NumStr))
+            TextOut(HpDC, X2 - NumLen * 2.5, Y2, NumStr, Len(NumStr))
         Next i
 
         'colocação dos deltas de 0.1 ppm
@@ -361,7 +361,7 @@ Partial Public Class Form2
         Dim resto2 As Single
         Dim vNintVar As String
         Dim NumStr As String
-        Dim ItemIndex As Short
+        Dim NumLen As Short
 
         '-----------------------------------desenhar o espectro
         'moveto inicial
@@ -450,10 +450,10 @@ Partial Public Class Form2
             newPic1.DrawLine(Pens.Black, XPic, Y1, X2, Y2)
 
             NumStr = CStr(FdeltaST)
-            ItemIndex = Len(NumStr)
+            NumLen = Len(NumStr)
             ' Moves the label 2 px plus 3 px per character left so it sits roughly centred on the
             ' tick.
-            newPic1.DrawString(NumStr, drawFont, Brushes.Black, X2 - 2 - 3 * ItemIndex, Y2)
+            newPic1.DrawString(NumStr, drawFont, Brushes.Black, X2 - 2 - 3 * NumLen, Y2)
 
             For i = 1 To Int((XnmrHz(NInic) - XnmrHz(NFin)) / SFMeu)
                 XPic = Round((XnmrHz(NInic) / SFMeu - FdeltaST + i) * XMult)
@@ -463,9 +463,9 @@ Partial Public Class Form2
                 newPic1.DrawLine(Pens.Black, XPic, Y1, X2, Y2)
 
                 NumStr = CStr(FdeltaST - i)
-                ItemIndex = Len(NumStr)
+                NumLen = Len(NumStr)
 
-                newPic1.DrawString(NumStr, drawFont, Brushes.Black, X2 - 2 - 3 * ItemIndex, Y2)
+                newPic1.DrawString(NumStr, drawFont, Brushes.Black, X2 - 2 - 3 * NumLen, Y2)
             Next i
 
             'colocação dos deltas de 0.1 ppm
@@ -582,15 +582,15 @@ Partial Public Class Form2
 
     Private Sub Command12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command12.Click
         Dim LastNInic As Integer
-        Dim Díffnum As Integer, LastNFin As Integer
+        Dim Diffnum As Integer, LastNFin As Integer
         LastNInic = NInic : LastNFin = NFin
 
         'função escalamento
-        Díffnum = NFin - NInic
+        Diffnum = NFin - NInic
         ' A tenth of the range is cut from each end. "/" gives a Double that is rounded back to
         ' Integer (halves to even), e.g. 1..1001 becomes 101..901.
-        NInic = NInic + Díffnum / 10
-        NFin = NFin - Díffnum / 10
+        NInic = NInic + Diffnum / 10
+        NFin = NFin - Diffnum / 10
 
         ' Below 7 points the old range is kept and zoom-in is disabled, but the redraw below still
         ' runs.
@@ -646,20 +646,20 @@ Partial Public Class Form2
     End Sub
 
     Private Sub Command13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command13.Click
-        Dim Díffnum As Integer
+        Dim Diffnum As Integer
 
         Command12.Enabled = True
         ToolStripButton9.Enabled = True
 
         'função escalamento
-        Díffnum = NFin - NInic
+        Diffnum = NFin - NInic
         ' Widens the range by a tenth at each end, clamped to 1..NPont.
-        NInic = NInic - Díffnum / 10
+        NInic = NInic - Diffnum / 10
         If NInic < 1 Then
             NInic = 1
         End If
 
-        NFin = NFin + Díffnum / 10
+        NFin = NFin + Diffnum / 10
         If NFin > NPont Then
             NFin = NPont
         End If

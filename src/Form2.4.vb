@@ -201,7 +201,7 @@ Partial Public Class Form2
 	Private Sub PictureBox1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseDown
 		Dim X As Single = e.X
 		Dim Y As Single = e.Y
-		Dim Middle_Renamed As Single
+		Dim Middle As Single
 		
 		' Mouse handling is ignored until a spectrum is open.
 		If FirstSpectrumOpen = False Then Exit Sub
@@ -236,11 +236,11 @@ Partial Public Class Form2
 				' For example, NInic 100 and NFin 300 give Middle 100, so a peak at point 500
 				' gives 400..600. The view is left unchanged if the new window would run past
 				' either end of the data.
-				Middle_Renamed = (NFin - NInic) / 2
-				If Npos - Middle_Renamed >= 0 And Npos + Middle_Renamed <= NPont Then
+				Middle = (NFin - NInic) / 2
+				If Npos - Middle >= 0 And Npos + Middle <= NPont Then
 					
-					NInic = Npos - Middle_Renamed
-					NFin = Npos + Middle_Renamed
+					NInic = Npos - Middle
+					NFin = Npos + Middle
 					If ModeAPI Then
 						GrafMesmo(PictureBox1)
 					ElseIf ModeVB Then 
@@ -577,8 +577,8 @@ Partial Public Class Form2
 		Dim LogH As Integer
 		Dim HSize As Integer
 		Dim VSize As Integer
-		Dim HRef As Integer
-		Dim HMemMeta As Integer
+		Dim HorzRes As Integer
+		Dim VertRes As Integer
 		Dim HpDC As Integer
 
 		'========================================================================
@@ -587,15 +587,14 @@ Partial Public Class Form2
 		Dim DeskHDC As Integer
 		Dim HFileCode As Integer
 		Dim RetVal2 As Integer
-		Dim Dummy As IntPtr
+		Dim HClipData As IntPtr
 
 		' Get the screen DC
 		DeskHDC = GetDC(0)
 
 		' Get the screen resolution, size and pixel density
-		HRef = GetDeviceCaps(DeskHDC, 8) ' HORZRES
-		' HRef and HMemMeta hold the horizontal and vertical resolutions in pixels, not handles.
-		HMemMeta = GetDeviceCaps(DeskHDC, 10) ' VERTRES
+		HorzRes = GetDeviceCaps(DeskHDC, 8) ' HORZRES
+		VertRes = GetDeviceCaps(DeskHDC, 10) ' VERTRES
 		HSize = GetDeviceCaps(DeskHDC, 4) ' HORZSIZE
 		VSize = GetDeviceCaps(DeskHDC, 6) ' VERTSIZE
 		LogW = GetDeviceCaps(DeskHDC, 88) ' LOGPIXELSX
@@ -624,7 +623,7 @@ Partial Public Class Form2
 			Call SetMapMode(HpDC, 8)
 			Call SetWindowExtEx(HpDC, (Escala * LogW), (Escala2 * LogH), MaxExtent)
 			' Set ViewPort Ext (In Device Units)
-			Call SetViewportExtEx(HpDC, (Escala * 25.4 * HRef / HSize), (Escala2 * 25.4 * HMemMeta / VSize), MaxExtent)
+			Call SetViewportExtEx(HpDC, (Escala * 25.4 * HorzRes / HSize), (Escala2 * 25.4 * VertRes / VSize), MaxExtent)
 
 			' Copiando stays True only while the graph is drawn into the metafile.
 			Copiando = True
@@ -644,9 +643,9 @@ Partial Public Class Form2
 		Call EmptyClipboard()
 
 		' Format 14 is CF_ENHMETAFILE.
-		Dummy = SetClipboardData(14, HFileCode)
+		HClipData = SetClipboardData(14, HFileCode)
 		RetVal2 = CloseClipboard()
-		If Dummy = IntPtr.Zero Then Call DeleteEnhMetaFile(HFileCode)
+		If HClipData = IntPtr.Zero Then Call DeleteEnhMetaFile(HFileCode)
 		Call ReleaseDC(0, DeskHDC)
 		Copiando = False
 
@@ -664,14 +663,14 @@ Partial Public Class Form2
 		Dim HWidth As Integer
 		Dim pos As Integer
         Dim Pt As POINTAPI
-		Dim Largura As Integer
+		Dim AlturaTotal As Integer
 		Dim AlturaPlot As Integer
         Dim drawtext As String
 
 
 		HWidth = PictureBox1.ClientRectangle.Width
-		' Largura is the total frame height: plot, lower picture box and header panel.
-		Largura = (PictureBox1.ClientRectangle.Height + PictureBox2.ClientRectangle.Height + Panel3.ClientRectangle.Height)
+		' The total frame height: plot, lower picture box and header panel.
+		AlturaTotal = (PictureBox1.ClientRectangle.Height + PictureBox2.ClientRectangle.Height + Panel3.ClientRectangle.Height)
 		AlturaPlot = (Panel3.ClientRectangle.Height)
 		
 		' Solid black pen
@@ -681,8 +680,8 @@ Partial Public Class Form2
 		' Draws a rectangle around the outer window
 		Call MoveToEx(HpDC, 0, 0, Pt)
 		Call LineTo(HpDC, HWidth, 0)
-		Call LineTo(HpDC, HWidth, Largura)
-		Call LineTo(HpDC, 0, Largura)
+		Call LineTo(HpDC, HWidth, AlturaTotal)
+		Call LineTo(HpDC, 0, AlturaTotal)
 		Call LineTo(HpDC, 0, 0)
 		
 		' Separates the header panel from the plot.
@@ -690,14 +689,14 @@ Partial Public Class Form2
 		Call LineTo(HpDC, HWidth, AlturaPlot)
 		
 		' These offset lines at +1 to +3 pixels draw a shadow along the right and bottom edges.
-		Call MoveToEx(HpDC, 1, Largura + 1, Pt)
-		Call LineTo(HpDC, HWidth + 1, Largura + 1)
+		Call MoveToEx(HpDC, 1, AlturaTotal + 1, Pt)
+		Call LineTo(HpDC, HWidth + 1, AlturaTotal + 1)
 		Call LineTo(HpDC, HWidth + 1, 1)
 		Call LineTo(HpDC, HWidth + 2, 2)
-		Call LineTo(HpDC, HWidth + 2, Largura + 2)
-		Call LineTo(HpDC, 2, Largura + 2)
-		Call LineTo(HpDC, 3, Largura + 3)
-		Call LineTo(HpDC, HWidth + 2, Largura + 3)
+		Call LineTo(HpDC, HWidth + 2, AlturaTotal + 2)
+		Call LineTo(HpDC, 2, AlturaTotal + 2)
+		Call LineTo(HpDC, 3, AlturaTotal + 3)
+		Call LineTo(HpDC, HWidth + 2, AlturaTotal + 3)
 		
 		Call SelectObject(HpDC, HOldPen)
 		Call DeleteObject(HNewPen)

@@ -44,9 +44,9 @@ Module Module1
     ''' the fields by position.
     ''' </summary>
     Public Structure RECT
-        Dim Left_Renamed As Integer
+        Dim Left As Integer
         Dim Top As Integer
-        Dim Right_Renamed As Integer
+        Dim Right As Integer
         Dim Bottom As Integer
     End Structure
     ' Begin: Variables and Structures to draw to a picture box (not in use)
