@@ -301,7 +301,7 @@ Partial Public Class Form2
 			If ModeAPI Then
 				GrafMesmo(PictureBox1)
 			ElseIf ModeVB Then 
-				GrafMesmoVB((0), (0))
+				GrafMesmoVB(0, 0)
 			End If
 		End If
 		
@@ -348,7 +348,7 @@ Partial Public Class Form2
 			If ModeAPI Then
 				GrafMesmo(PictureBox1)
 			ElseIf ModeVB Then 
-				GrafMesmoVB((0), (0))
+				GrafMesmoVB(0, 0)
 			End If
 			ScrollActive = True
 			HScrollBar1.Enabled = True
@@ -382,7 +382,7 @@ Partial Public Class Form2
 		If ModeAPI Then
 			GrafMesmo(PictureBox1)
 		ElseIf ModeVB Then 
-			GrafMesmoVB((0), (0))
+			GrafMesmoVB(0, 0)
 		End If
 		
 	End Sub

@@ -282,9 +282,9 @@ Partial Public Class Form2
     Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseMove
 
 		Dim Power As Double
-		' MouseButtons.Left is &H100000, so integer division gives 1 for the left button alone, 0
+		' Integer division by MouseButtons.Left gives 1 for the left button alone, 0
 		' for no button, and other values for right, middle or combined buttons.
-		Dim Button As Short = e.Button \ &H100000
+		Dim Button As Short = e.Button \ MouseButtons.Left
 		Dim X As Single = e.X
 		Dim Y As Single = e.Y
 		
@@ -556,8 +556,8 @@ Partial Public Class Form2
 			
 			fm = "Position the mouse cursor over the desired reference peak; left click" & vbCrLf & "when the line becomes red and the cursor becomes a hand." & vbCrLf & vbCrLf & "To cancel the operation after closing this box, use the right mouse button."
 			Ret = MsgBox(fm, MsgBoxStyle.OKCancel, "Find Reference")
-			' 1 is the value of OK. Cancel leaves reference picking off.
-			If Ret = 1 Then FindingReference = True
+			' Cancel leaves reference picking off.
+			If Ret = MsgBoxResult.Ok Then FindingReference = True
 		End If
 	End Sub
 
@@ -642,8 +642,7 @@ Partial Public Class Form2
     	Call OpenClipboard(me.Handle)
 		Call EmptyClipboard()
 
-		' Format 14 is CF_ENHMETAFILE.
-		HClipData = SetClipboardData(14, HFileCode)
+		HClipData = SetClipboardData(CF_ENHMETAFILE, HFileCode)
 		RetVal2 = CloseClipboard()
 		If HClipData = IntPtr.Zero Then Call DeleteEnhMetaFile(HFileCode)
 		Call ReleaseDC(0, DeskHDC)
@@ -674,7 +673,7 @@ Partial Public Class Form2
 		AlturaPlot = (Panel3.ClientRectangle.Height)
 		
 		' Solid black pen
-		HNewPen = CreatePen(0, 0, System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.Black))
+		HNewPen = CreatePen(PS_SOLID, 0, System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.Black))
 		HOldPen = SelectObject(HpDC, HNewPen)
 		
 		' Draws a rectangle around the outer window
@@ -754,8 +753,8 @@ Partial Public Class Form2
 	End Sub
 	
 	Private Sub TextBox1_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
-        ' Enter (character 13) redraws the graph.
-        If Asc(e.KeyChar) = 13 Then Call Grafico()
+        ' Enter redraws the graph.
+        If e.KeyChar = ControlChars.Cr Then Call Grafico()
     End Sub
 	
 	Private Sub ToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem2.Click
