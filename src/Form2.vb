@@ -175,7 +175,7 @@ NoAdj:
             Ynmrmin = 10000
             For i = 1 To NPont
                 ' FileGet reads in the platform's little-endian order, which is why the BYTORDP =
-                ' 1 case above builds each value by hand.
+                ' 1 case below builds each value by hand.
                 FileGet(1, Ynmr(i))
                 If Ynmrmax < Ynmr(i) Then
                     Ynmrmax = Ynmr(i)
